@@ -1,0 +1,15 @@
+namespace QuariRex.My {
+    using Microsoft.VisualBasic.CompilerServices;
+    using System.CodeDom.Compiler;
+    using System.ComponentModel;
+    using System.Diagnostics;
+    
+    [EditorBrowsable(EditorBrowsableState.Never)]
+    [GeneratedCode("MyTemplate", "10.0.0.0")]
+    internal class MyComputer : Microsoft.VisualBasic.Devices.Computer {
+        [DebuggerHidden()]
+        [EditorBrowsable(EditorBrowsableState.Never)]
+        public MyComputer() {
+        }
+    }
+}
