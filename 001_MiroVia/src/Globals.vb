@@ -24,6 +24,7 @@ Partial Friend NotInheritable Class Globals
     ''' </summary>
     Private Shared _factory As Microsoft.Office.Tools.Outlook.Factory
 
+    Private Shared _ThisAddIn As ThisAddIn
     Private Shared _ThisRibbonCollection As ThisRibbonCollection
     Private Shared _ThisFormRegionCollection As ThisFormRegionCollection
 

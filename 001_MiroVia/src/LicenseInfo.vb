@@ -5,7 +5,7 @@ Public Class LicenseInfo
     ''' </summary>
     Const PURCHASE_URL As String = "www.shop.example/Pages/ZoomIn.aspx"
 
-    Dim logger As NLog.Logger
+    Dim logger As NLog.Logger = NLog.LogManager.GetCurrentClassLogger()
 
     Private ptGBTrial As Point
     Private ptGBLicenseTrialPosition As Point
@@ -27,6 +27,12 @@ Public Class LicenseInfo
         Dim lfLicensing As New QuariRex.LicenseFunctions
 
         Me.Text = ThisAddIn.rmStringMsgs.GetString("LicenseInfo_DialogTitle")
+
+        ' The designer puts the licence group below the trial group; with the trial group hidden
+        ' it takes the trial group's place.
+        ptGBTrial = gbTrial.Location
+        ptGBLicenseTrialPosition = gbLicenseDetails.Location
+        ptGBLicenseNoTrialPosition = gbTrial.Location
 
         ' Status 2 is trial and 3 is expired; both show the trial group and the Register button.
         ' Status 1 hides them and shows the saved details. Any other value matches no case, so the
@@ -112,10 +118,10 @@ Public Class LicenseInfo
                     ThisAddIn.stLicenseDetails.sRegistrationKey = txtRegistrationKey.Text
 
                     'Write the new details to the registry.
-                    If ldLicenseDetails.WriteLicenseDetails("MiroViaIn", QuariRex.LicenseDetails.enumLicenseVersion.MultiPC, _
+                    If ldLicenseDetails.WriteLicenseDetails("MiroViaIn", QuariRex.LicenseDetails.enumLicenseVersion.RETAIL_VERSION, _
                                                         ThisAddIn.stLicenseDetails) = True Then
 
-                        MsgBox(ThisAddIn.rmStringMsgs.GetString("LicenseInfo_SuccessfulRegistration"), vbOKOnly, ThisAddIn.rmStringMsgs.GetString("MiroVia_MessageBoxTitle"))
+                        MsgBox(ThisAddIn.rmStringMsgs.GetString("LicenseInfo_SuccessfulRegistration"), vbOKOnly, ThisAddIn.rmStringMsgs.GetString("RalvoNexZooom_MessageBoxTitle"))
                         ' The status becomes full only after the registry write succeeds. A failed
                         ' write keeps the trial layout and the Register button.
                         ThisAddIn.iLicenseStatus = 1
@@ -134,12 +140,12 @@ Public Class LicenseInfo
 
                     Else
                         logger.Error("Unable to write registration details to registry.")
-                        MsgBox(ThisAddIn.rmStringMsgs.GetString("LicenseInfo_CannotWriteToRegistry"), vbOKOnly, ThisAddIn.rmStringMsgs.GetString("MiroVia_MessageBoxTitle"))
+                        MsgBox(ThisAddIn.rmStringMsgs.GetString("LicenseInfo_CannotWriteToRegistry"), vbOKOnly, ThisAddIn.rmStringMsgs.GetString("RalvoNexZooom_MessageBoxTitle"))
                     End If
 
                 Case Else
                     'Entries made are invalid.
-                    MsgBox(ThisAddIn.rmStringMsgs.GetString("LicenseInfo_InvalidRegistration"), vbOKOnly, ThisAddIn.rmStringMsgs.GetString("MiroVia_MessageBoxTitle"))
+                    MsgBox(ThisAddIn.rmStringMsgs.GetString("LicenseInfo_InvalidRegistration"), vbOKOnly, ThisAddIn.rmStringMsgs.GetString("RalvoNexZooom_MessageBoxTitle"))
                     ' Only the email address is logged, never the key.
                     logger.Error("Invalid registration entered - Email address: " & txtEmailAddress.Text)
             End Select

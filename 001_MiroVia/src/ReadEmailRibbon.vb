@@ -36,6 +36,18 @@ Public Class ReadEmailRibbon
 
     End Function
 
+    ''' <summary>
+    ''' Named by onAction in the ribbon XML: saves the zoom of the window the button was clicked in
+    ''' for every later window.
+    ''' </summary>
+    Public Sub btnSaveZoomAction(ByVal control As IRibbonControl)
+        If ThisAddIn.iLicenseStatus = QuariRex.LicenseFunctions.enumLicenseStatuses.TRIAL_EXPIRED Then
+            MsgBox(ThisAddIn.rmStringMsgs.GetString("ReadEmailRibbon_ExpiredTrial"), vbOKOnly, ThisAddIn.rmStringMsgs.GetString("RalvoNexZooom_MessageBoxTitle"))
+        Else
+            ThisAddIn.zoomSettings.WriteZoomSettings(control.Context.WordEditor.Windows(1).View.Zoom.Percentage)
+        End If
+    End Sub
+
     Public Sub btnHelpAction(ByVal control As IRibbonControl)
         Dim frm As New LicenseInfo
         frm.ShowDialog()

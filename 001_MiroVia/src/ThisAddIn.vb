@@ -17,7 +17,8 @@ Partial Public NotInheritable Class ThisAddIn
 #Region "Form level Variable Declaratons"
 
     'generic variables
-    Private Shared gbEnterprise As Boolean = False
+    Private Const APPNAME As String = "MiroViaIn"
+    Friend Shared gbEnterprise As Boolean = False
     Private WithEvents inspectors As Outlook.Inspectors
     Private WithEvents openInspector As Outlook.Inspector
     Private Shared bChangeZoom As Boolean = True
@@ -28,18 +29,23 @@ Partial Public NotInheritable Class ThisAddIn
     Private iPercent As Integer = -2 
 
     'Globalised Variables
-    Private Shared rmStringMsgs As ResourceManager = _
+    Friend Shared rmStringMsgs As ResourceManager = _
         New ResourceManager("MiroVia.MiroViaInStrings", GetType(LicenseInfo).Assembly)
 
     ''' <summary>
     ''' Trial length in days, passed to GetLicenseStatus on every startup.
     ''' </summary>
-    Private Shared iTrialDaysDuration As Integer = 14
+    Friend Shared iTrialDaysDuration As Integer = 14
 
     'Licensing details
-    Dim stLicenseDetails As License
-    Dim iLicenseStatus As QuariRex.LicenseAndProductDetails.enumLicenseStatuses
+    Friend Shared stLicenseDetails As LicenseDetails.License
+    Friend Shared iLicenseStatus As QuariRex.LicenseFunctions.enumLicenseStatuses
 
+
+    ''' <summary>
+    ''' The one zoom store of the add-in; its cache lives as long as the add-in.
+    ''' </summary>
+    Friend Shared zoomSettings As New OutlookZoom
 
     Private logger As Logger = LogManager.GetCurrentClassLogger()
 
@@ -163,7 +169,7 @@ Partial Public NotInheritable Class ThisAddIn
         ' The LICENSE_TYPE part always logs the Enterprise enum name, not the licence actually
         ' installed.
         logger.Trace("STARTING ADDIN STARTUP. gbEnterprise value: " + gbEnterprise.ToString _
-                                        + "; LICENSE_TYPE: " + LicenseDetails.enumLicenseVersion.Enterprise.ToString)
+                                        + "; LICENSE_TYPE: " + LicenseDetails.enumLicenseVersion.ENTERPRISE_VERSION.ToString)
         Dim licenseInfo As New LicenseDetails
         Dim licFunctions As New QuariRex.LicenseFunctions
 
@@ -173,7 +179,7 @@ Partial Public NotInheritable Class ThisAddIn
             inspectors = Me.Application.Inspectors
 
             'Get the license details
-            If licenseInfo.GetLicenseDetails(APPNAME, LicenseDetails.enumLicenseVersion.Enterprise, stLicenseDetails) = False Then 'Must be no actual level details so set the version to nothing.
+            If licenseInfo.GetLicenseDetails(APPNAME, LicenseDetails.enumLicenseVersion.ENTERPRISE_VERSION, stLicenseDetails) = False Then 'Must be no actual level details so set the version to nothing.
                 logger.Trace("License details not found. Setting stLicenseDetails to nothing")
 
                 ' With no stored licence details, Nothing is passed so the status depends on the
@@ -227,6 +233,34 @@ Partial Public NotInheritable Class ThisAddIn
         logger.Trace("STARTING Inspector_Activate")
         ChangeZoom()
         logger.Trace("DONE with Inspector_Activate")
+    End Sub
+
+    Private Sub ChangeZoom()
+        Dim sTitle As String = rmStringMsgs.GetString("RalvoNexZooom_MessageBoxTitle")
+
+        ' An expired trial leaves the zoom alone.
+        If iLicenseStatus = QuariRex.LicenseFunctions.enumLicenseStatuses.TRIAL_EXPIRED Then
+            MsgBox(rmStringMsgs.GetString("ReadEmailRibbon_ExpiredTrial"), vbOKOnly, sTitle)
+            Return
+        End If
+
+        ' The trial message shows once a session.
+        If iLicenseStatus = QuariRex.LicenseFunctions.enumLicenseStatuses.VALID_TRIAL AndAlso Not bTrialMessageDisplayed Then
+            bTrialMessageDisplayed = True
+            Dim licFunctions As New QuariRex.LicenseFunctions
+            MsgBox(String.Format(rmStringMsgs.GetString("ReadEmailRibbon_TrialMessage"), _
+                                 licFunctions.GetTrialDaysLeft(iTrialDaysDuration)), vbOKOnly, sTitle)
+        End If
+
+        If bChangeZoom Then
+            Dim iSavedZoom As Integer = zoomSettings.GetZoomSettings()
+            logger.Trace("Saved zoom: " & iSavedZoom)
+            If iSavedZoom > 0 Then
+                openInspector.WordEditor.windows(1).view.zoom.percentage = iSavedZoom
+                iPercent = iSavedZoom
+            End If
+            bChangeZoom = False
+        End If
     End Sub
 
     Private Sub CheckZoom_Handler(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tmrCheckZoom.Elapsed
