@@ -11,7 +11,7 @@ Imports Microsoft.Win32
 Public Class OutlookHost
     Implements IDisposable
 
-    Friend Const ZOOM_KEY As String = "Software\RalvoNex\MiroViaIn"
+    Private Const ZOOM_KEY As String = "Software\RalvoNex\MiroViaIn"
 
     Private ReadOnly output As New StringWriter
     Private ReadOnly answered As New HashSet(Of Form)
@@ -30,12 +30,12 @@ Public Class OutlookHost
 
     ''' <summary>Runs a typed command and returns what the host printed for it.</summary>
     Friend Function Command(ByVal line As String) As String
-        Dim start = Output.ToString().Length
+        Dim start = output.ToString().Length
         Host.Command(line)
-        Return Output.ToString().Substring(start)
+        Return output.ToString().Substring(start)
     End Function
 
-    ReadOnly Property Printed As String
+    Friend ReadOnly Property Printed As String
         Get
             Return output.ToString()
         End Get
