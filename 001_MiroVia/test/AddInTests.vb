@@ -2,7 +2,7 @@ Imports System.Threading.Tasks
 Imports QuariRex.LicenseFunctions
 
 <Collection("Outlook")>
-Public Class ZoomTests
+Public Class AddInTests
     Private ReadOnly outlook As OutlookHost
 
     Public Sub New(ByVal outlook As OutlookHost)
@@ -68,15 +68,6 @@ Public Class ZoomTests
         Finally
             ThisAddIn.iLicenseStatus = enumLicenseStatuses.VALID_TRIAL
         End Try
-    End Sub
-End Class
-
-<Collection("Outlook")>
-Public Class LicenseDialogTests
-    Private ReadOnly outlook As OutlookHost
-
-    Public Sub New(ByVal outlook As OutlookHost)
-        Me.outlook = outlook
     End Sub
 
     ''' <summary>Clicks the licence button and hands the dialog, on its own thread, to use; then closes it.</summary>

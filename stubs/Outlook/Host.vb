@@ -12,7 +12,7 @@ Public Class Host
 
     Private Const COMMANDS As String = "commands: open N | zoom | zoom N | click ID | quit"
 
-    Public ReadOnly Application As New Application
+    Private ReadOnly Application As New Application
     Private ReadOnly output As TextWriter
     Private ReadOnly addIn As OutlookAddInBase
     Private ReadOnly ribbon As IRibbonExtensibility
