@@ -38,6 +38,7 @@ Public Class OutlookZoom
                     ' A key without the value gives CInt(Nothing), which is 0; a value that is not
                     ' numeric throws here and is rethrown below.
                     iZoom = CInt(regKey.GetValue(REG_KEY_NAME))
+                    regKey.Close()
                     iReadStatus = eNumReadStatus.ValueFound
                 Else
                     logger.Error("Registry key " & REG_KEY_PATH & " not found.")
@@ -76,6 +77,7 @@ Public Class OutlookZoom
 
                 If regKey IsNot Nothing Then
                     regKey.SetValue(REG_KEY_NAME, piZoomSetting)
+                    regKey.Close()
                     ' Keeps the cache in step, so GetZoomSettings returns this value without
                     ' rereading the registry.
                     iZoom = piZoomSetting

@@ -6,7 +6,6 @@ Imports System.ComponentModel
 Imports System.CodeDom.Compiler
 Imports QuariRex.LicenseDetails
 Imports NLog
-Imports System.Timers
 
 <Microsoft.VisualStudio.Tools.Applications.Runtime.StartupObjectAttribute(0), _
  PermissionSet(SecurityAction.Demand, Name:="FullTrust")> _
@@ -217,9 +216,10 @@ Partial Public NotInheritable Class ThisAddIn
             ' Reset for every new window so each one gets the zoom applied again.
             bChangeZoom = True
             ' Poll every 100 ms because the new window's editor is not ready yet. Assigning the
-            ' WithEvents field re-wires CheckZoom_Handler to this timer, and Elapsed runs on a
-            ' thread-pool thread.
-            tmrCheckZoom = New System.Timers.Timer(100)
+            ' WithEvents field re-wires CheckZoom_Handler to this timer, and Tick runs on Outlook's
+            ' UI thread, one tick at a time. The previous window's timer is disposed first.
+            If tmrCheckZoom IsNot Nothing Then tmrCheckZoom.Dispose()
+            tmrCheckZoom = New System.Windows.Forms.Timer With {.Interval = 100}
             tmrCheckZoom.Enabled = True
         Catch ex As Exception
             logger.Error("Error while assigning openInspector. Error: " & ex.ToString())
@@ -263,7 +263,7 @@ Partial Public NotInheritable Class ThisAddIn
         End If
     End Sub
 
-    Private Sub CheckZoom_Handler(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tmrCheckZoom.Elapsed
+    Private Sub CheckZoom_Handler(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrCheckZoom.Tick
         logger.Trace("STARTING CheckZoom_Handler")
 
         ' WordEditor stays Nothing until the window's editor exists, so the timer keeps ticking
@@ -281,7 +281,7 @@ Partial Public NotInheritable Class ThisAddIn
 
     End Sub
 
-    Private WithEvents tmrCheckZoom As System.Timers.Timer
+    Private WithEvents tmrCheckZoom As System.Windows.Forms.Timer
 
 #End Region
 

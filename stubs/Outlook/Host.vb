@@ -14,13 +14,27 @@ Public Class Host
 
     Private ReadOnly Application As New Application
     Private ReadOnly output As TextWriter
-    Private ReadOnly addIn As OutlookAddInBase
-    Private ReadOnly ribbon As IRibbonExtensibility
+    Private addIn As OutlookAddInBase
+    Private ribbon As IRibbonExtensibility
     Private ReadOnly buttons As New List(Of XElement)
     Private ReadOnly windows As New List(Of Inspector)
+    ''' <summary>Outlook's UI thread, with its message loop: the add-in starts and every command runs on it.</summary>
+    Private ReadOnly ui As New System.Windows.Forms.Control
 
     Public Sub New(ByVal addInAssembly As Assembly, ByVal output As TextWriter)
         Me.output = output
+        Dim ready As New Threading.ManualResetEvent(False)
+        Dim thread As New Threading.Thread(Sub()
+                                               Dim handle = ui.Handle
+                                               ready.Set()
+                                               System.Windows.Forms.Application.Run()
+                                           End Sub) With {.IsBackground = True}
+        thread.Start()
+        ready.WaitOne()
+        ui.Invoke(Sub() Start(addInAssembly))
+    End Sub
+
+    Private Sub Start(ByVal addInAssembly As Assembly)
         Dim addInType = addInAssembly.GetTypes().First(Function(t) t.IsDefined(GetType(StartupObjectAttribute), False))
         addIn = CType(Activator.CreateInstance(addInType, New Factory(), Application), OutlookAddInBase)
         addIn.Initialize()
@@ -37,8 +51,12 @@ Public Class Host
         Next
     End Sub
 
-    ''' <summary>Runs one typed command; False once the add-in is shut down.</summary>
+    ''' <summary>Runs one typed command on Outlook's UI thread; False once the add-in is shut down.</summary>
     Public Function Command(ByVal line As String) As Boolean
+        Return CBool(ui.Invoke(New Func(Of Boolean)(Function() Run(line))))
+    End Function
+
+    Private Function Run(ByVal line As String) As Boolean
         Dim words = line.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
         Dim number As Integer
         Try

@@ -22,10 +22,13 @@ Namespace Microsoft.Office.Interop.Outlook
     ''' <summary>A mail window; its editor comes up a moment after the window opens.</summary>
     Public Class Inspector
         Private ReadOnly opened As Date = Date.Now
+        Private ReadOnly uiThread As Threading.Thread = Threading.Thread.CurrentThread
         Friend ReadOnly Editor As New MailEditor
 
         Public ReadOnly Property WordEditor As Object
             Get
+                ' Outlook's objects answer only on its UI thread, where the window was opened.
+                If Threading.Thread.CurrentThread IsNot uiThread Then Throw New InvalidOperationException("Outlook's object model was called off its UI thread.")
                 Return If((Date.Now - opened).TotalMilliseconds < 300, Nothing, Editor)
             End Get
         End Property
