@@ -25,7 +25,7 @@ Public Class Host
         Me.output = output
         Dim ready As New Threading.ManualResetEvent(False)
         Dim thread As New Threading.Thread(Sub()
-                                               Dim handle = ui.Handle
+                                               Dim handle = ui.Handle ' creating the handle ties ui to this thread, for Invoke
                                                ready.Set()
                                                System.Windows.Forms.Application.Run()
                                            End Sub) With {.IsBackground = True}
